@@ -176,7 +176,9 @@ Module MD
     ''' Registry Editor opens at the key kept in its LastKey.
     ''' </summary>
     Public Sub gotokey(ByVal key As String)
-        Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", "LastKey", "My Computer\" + key)
+        Dim regedit As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Applets\Regedit")
+        regedit.SetValue("LastKey", "My Computer\" + key)
+        regedit.Close()
         Shell("regedit.exe", AppWinStyle.NormalFocus)
     End Sub
 End Module

@@ -583,9 +583,9 @@ Public Class Main
         Slb.Text = shareddll.Name
         For Each valuename As String In shareddll.GetValueNames
             If File.Exists(valuename) = False Then
-                ' The "dword:" prefix makes backupvalue write the data without quotes. For
-                ' example, a count of 3 becomes "dword:00000003".
-                Dim valuedata As String = "dword:" + shareddll.GetValue(valuename).ToString.PadLeft(8, "0")
+                ' The "dword:" prefix makes backupvalue write the data without quotes. A .reg
+                ' dword is hexadecimal, so a count of 12 becomes "dword:0000000C".
+                Dim valuedata As String = "dword:" + Hex(shareddll.GetValue(valuename)).PadLeft(8, "0")
                 additem(shareddll.Name, valuename, valuedata, ds(2), "value")
             End If
         Next

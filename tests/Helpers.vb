@@ -1,0 +1,94 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Drives the program's forms as a user would. tests/run gives the tests their own Mono registry
+''' (HOME and MONO_REGISTRY_PATH), windir, and the stand-ins on PATH.
+''' </summary>
+Module Helpers
+    Public Function openmain() As Main
+        Dim form As New Main
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    Public Sub pump(ByVal seconds As Double)
+        Dim stopat As Date = Now.AddSeconds(seconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop Until Now > stopat
+    End Sub
+
+    Public Sub scan(ByVal form As Main)
+        form.Butscan.PerformClick()
+        Dim stopat As Date = Now.AddSeconds(60)
+        Do
+            Application.DoEvents()
+        Loop Until form.Butscan.Enabled Or Now > stopat
+    End Sub
+
+    ''' <summary>
+    ''' Runs action on the next dialog that opens over Main (a MessageBox or Restore), then closes it
+    ''' with result unless action closed it.
+    ''' </summary>
+    Public Sub ondialog(ByVal action As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each form As Form In Application.OpenForms
+                                       If form.Modal Then
+                                           timer.Stop()
+                                           action(form)
+                                           Exit Sub
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Presses the button of that text in the next MessageBox, and returns a function that tells
+    ''' the MessageBox's own text once it has been answered.
+    ''' </summary>
+    Public Function answer(ByVal button As String) As Func(Of String)
+        Dim shown As String = Nothing
+        ondialog(Sub(box)
+                     shown = String.Join(" ", box.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                     CType(box.Controls.Cast(Of Control).First(Function(c) c.Text = button), Button).PerformClick()
+                 End Sub)
+        Return Function() shown
+    End Function
+
+    Public Function rows(ByVal form As Main) As List(Of String)
+        Return form.LV.Items.Cast(Of ListViewItem).Select(Function(item) String.Join("|", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToList
+    End Function
+
+    Public Function row(ByVal form As Main, ByVal key As String, Optional ByVal valuename As String = "") As ListViewItem
+        Return form.LV.Items.Cast(Of ListViewItem).First(Function(item) String.Compare(item.SubItems(1).Text, key, True) = 0 And item.SubItems(2).Text = valuename)
+    End Function
+
+    ''' <summary>
+    ''' Writes a value and closes the key, which under Mono also puts it on disk where reg.exe reads.
+    ''' </summary>
+    Public Sub setvalue(ByVal key As String, ByVal name As String, ByVal value As Object, Optional ByVal kind As RegistryValueKind = RegistryValueKind.String)
+        Dim k As RegistryKey = gethive(key).CreateSubKey(getsubkey(key))
+        If name IsNot Nothing Then k.SetValue(name, value, kind)
+        k.Close()
+    End Sub
+
+    Public Function getvalue(ByVal key As String, ByVal name As String) As Object
+        Dim k As RegistryKey = gethive(key).OpenSubKey(getsubkey(key))
+        If k Is Nothing Then Return Nothing
+        Return k.GetValue(name, Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames)
+    End Function
+
+    Public Function keyexists(ByVal key As String) As Boolean
+        Return gethive(key).OpenSubKey(getsubkey(key)) IsNot Nothing
+    End Function
+
+    Public Function field(ByVal form As Form, ByVal name As String) As Object
+        Return form.GetType.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
+    End Function
+End Module
