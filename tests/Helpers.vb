@@ -31,14 +31,15 @@ Module Helpers
     End Sub
 
     ''' <summary>
-    ''' Runs action on the next dialog that opens over Main (a MessageBox or Restore), then closes it
-    ''' with result unless action closed it.
+    ''' Runs action on the next dialog of that type that opens over Main within five seconds.
     ''' </summary>
-    Public Sub ondialog(ByVal action As Action(Of Form))
+    Public Sub ondialog(ByVal type As String, ByVal action As Action(Of Form))
         Dim timer As New Timer With {.Interval = 100}
+        Dim stopat As Date = Now.AddSeconds(5)
         AddHandler timer.Tick, Sub()
+                                   If Now > stopat Then timer.Stop()
                                    For Each form As Form In Application.OpenForms
-                                       If form.Modal Then
+                                       If form.Modal And form.Visible And form.GetType.Name = type Then
                                            timer.Stop()
                                            action(form)
                                            Exit Sub
@@ -50,12 +51,12 @@ Module Helpers
 
     ''' <summary>
     ''' Presses the button of that text in the next MessageBox, and returns a function that tells
-    ''' the MessageBox's own text once it has been answered.
+    ''' the MessageBox's own text (Mono's msgbox_text) once it has been answered.
     ''' </summary>
     Public Function answer(ByVal button As String) As Func(Of String)
         Dim shown As String = Nothing
-        ondialog(Sub(box)
-                     shown = String.Join(" ", box.Controls.Cast(Of Control).Select(Function(c) c.Text))
+        ondialog("MessageBoxForm", Sub(box)
+                     shown = field(box, "msgbox_text")
                      CType(box.Controls.Cast(Of Control).First(Function(c) c.Text = button), Button).PerformClick()
                  End Sub)
         Return Function() shown
@@ -86,6 +87,17 @@ Module Helpers
 
     Public Function keyexists(ByVal key As String) As Boolean
         Return gethive(key).OpenSubKey(getsubkey(key)) IsNot Nothing
+    End Function
+
+    ''' <summary>
+    ''' The key as reg.exe export writes it from disk, where other programs see the registry. Mono
+    ''' keeps the keys a program has opened in memory, so a program does not see what reg.exe
+    ''' import wrote into a key it holds open.
+    ''' </summary>
+    Public Function exported(ByVal key As String) As String
+        Dim file As String = Path.GetTempFileName
+        Shell("reg.exe export """ + key + """ """ + file + """", AppWinStyle.Hide, True)
+        Return IO.File.ReadAllText(file)
     End Function
 
     Public Function field(ByVal form As Form, ByVal name As String) As Object
