@@ -7,7 +7,11 @@ Imports System.Reflection
 ''' (HOME and MONO_REGISTRY_PATH), windir, and the stand-ins on PATH.
 ''' </summary>
 Module Helpers
+    ' the dialog timers of the test before stop when the next test opens Main
+    Dim timers As New List(Of Timer)
+
     Public Function openmain() As Main
+        timers.ForEach(Sub(t) t.Stop())
         Dim form As New Main
         form.Show()
         Application.DoEvents()
@@ -31,15 +35,16 @@ Module Helpers
     End Sub
 
     ''' <summary>
-    ''' Runs action on the next dialog of that type that opens over Main within five seconds.
+    ''' Runs action on the next dialog over Main that is ready for it, within five seconds.
     ''' </summary>
-    Public Sub ondialog(ByVal type As String, ByVal action As Action(Of Form))
+    Public Sub ondialog(ByVal ready As Func(Of Form, Boolean), ByVal action As Action(Of Form))
         Dim timer As New Timer With {.Interval = 100}
+        timers.Add(timer)
         Dim stopat As Date = Now.AddSeconds(5)
         AddHandler timer.Tick, Sub()
                                    If Now > stopat Then timer.Stop()
                                    For Each form As Form In Application.OpenForms
-                                       If form.Modal And form.Visible And form.GetType.Name = type Then
+                                       If form.Modal And form.Visible AndAlso ready(form) Then
                                            timer.Stop()
                                            action(form)
                                            Exit Sub
@@ -49,15 +54,21 @@ Module Helpers
         timer.Start()
     End Sub
 
+    Dim answered As New HashSet(Of Form)
+
     ''' <summary>
     ''' Presses the button of that text in the next MessageBox, and returns a function that tells
-    ''' the MessageBox's own text (Mono's msgbox_text) once it has been answered.
+    ''' the MessageBox's own text (Mono's msgbox_text) once it has been answered. Mono places a
+    ''' MessageBox's buttons after showing it, and keeps an answered one open for a while.
     ''' </summary>
     Public Function answer(ByVal button As String) As Func(Of String)
         Dim shown As String = Nothing
-        ondialog("MessageBoxForm", Sub(box)
+        Dim find As Func(Of Form, Button) = Function(box) box.Controls.OfType(Of Button).FirstOrDefault(Function(c) c.Text = button)
+        ondialog(Function(box) Not answered.Contains(box) AndAlso find(box) IsNot Nothing,
+                 Sub(box)
+                     answered.Add(box)
                      shown = field(box, "msgbox_text")
-                     CType(box.Controls.Cast(Of Control).First(Function(c) c.Text = button), Button).PerformClick()
+                     find(box).PerformClick()
                  End Sub)
         Return Function() shown
     End Function

@@ -16,7 +16,7 @@ Public Class RestoreTests
     ''' Opens Restore from Main's button and runs action on it while it is shown.
     ''' </summary>
     Sub onrestore(ByVal form As Main, ByVal action As Action(Of Restore))
-        ondialog("Restore", Sub(dialog)
+        ondialog(Function(dialog) TypeOf dialog Is Restore, Sub(dialog)
                      action(dialog)
                      dialog.Close()
                  End Sub)
