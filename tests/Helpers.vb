@@ -7,11 +7,7 @@ Imports System.Reflection
 ''' (HOME and MONO_REGISTRY_PATH), windir, and the stand-ins on PATH.
 ''' </summary>
 Module Helpers
-    ' the dialog timers of the test before stop when the next test opens Main
-    Dim timers As New List(Of Timer)
-
     Public Function openmain() As Main
-        timers.ForEach(Sub(t) t.Stop())
         Dim form As New Main
         form.Show()
         Application.DoEvents()
@@ -34,10 +30,14 @@ Module Helpers
         Loop Until form.Butscan.Enabled Or Now > stopat
     End Sub
 
+    Dim timers As New List(Of Timer)
+
     ''' <summary>
     ''' Runs action on the next dialog over Main that is ready for it, within five seconds.
     ''' </summary>
     Public Sub ondialog(ByVal ready As Func(Of Form, Boolean), ByVal action As Action(Of Form))
+        ' a timer still waiting belongs to a dialog that did not come, as when nothing was ticked
+        timers.ForEach(Sub(t) t.Stop())
         Dim timer As New Timer With {.Interval = 100}
         timers.Add(timer)
         Dim stopat As Date = Now.AddSeconds(5)
