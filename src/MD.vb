@@ -24,7 +24,7 @@ Module MD
     ''' </summary>
     Public ReadOnly Property language() As String
         Get
-            Return Registry.GetValue("HKEY_CURRENT_USER\Software\RegToy", "Language", "Việt Nam")
+            Return If(Registry.GetValue("HKEY_CURRENT_USER\Software\RegToy", "Language", Nothing), "Việt Nam")
         End Get
     End Property
 
@@ -113,8 +113,6 @@ Module MD
                 Return Registry.CurrentUser
             Case "HKEY_LOCAL_MACHINE", "HKLM"
                 Return Registry.LocalMachine
-            Case "HKEY_USERS", "HKU"
-                Return Registry.Users
         End Select
         Return Nothing
     End Function

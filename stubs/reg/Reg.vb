@@ -35,8 +35,6 @@ Module Reg
                 Return Registry.CurrentUser
             Case "HKEY_LOCAL_MACHINE", "HKLM"
                 Return Registry.LocalMachine
-            Case "HKEY_USERS", "HKU"
-                Return Registry.Users
         End Select
         Throw New ArgumentException("ERROR: Invalid key name.")
     End Function
