@@ -1,11 +1,11 @@
-Imports Microsoft.Win32
-Imports System.IO
-Imports System.Text
-
 ' Stand-in for Windows' reg.exe, which is not on this machine. It does the real work of the two
 ' commands RegToy Registry Cleaner runs, on Mono's registry:
 '   reg.exe export "HKCU\Software\X" "<file>"  writes the key and every subkey below it as a .reg file
 '   reg.exe import "<file>"                    writes each [key] section's values back, creating the keys
+Imports Microsoft.Win32
+Imports System.IO
+Imports System.Text
+
 Module Reg
     Function Main(ByVal args() As String) As Integer
         Select Case args(0).ToLower
