@@ -49,13 +49,12 @@ Public Class RestoreTests
     Public Sub restore_lists_new_backups_and_deletes_the_selected_one()
         Dim form As Main = DeleteTests.scanned()
         Dim first As String = deleted(form)
-        Dim second As String = Nothing
         onrestore(form, Sub(dialog) Assert.Equal({first}, listed(dialog)))
 
         ' a backup made while the program runs shows the next time the dialog opens
         Threading.Thread.Sleep(1000)
         form = DeleteTests.scanned()
-        second = deleted(form)
+        Dim second As String = deleted(form)
         onrestore(form, Sub(dialog)
                             Assert.Equal({first, second}, listed(dialog))
                             ' with nothing selected, both buttons do nothing
