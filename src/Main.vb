@@ -236,8 +236,8 @@ Public Class Main
     Public Sub showresult()
         changetext(TV.Nodes(0), nodename(nodename.Length - 1) + " : " + CStr(total))
         setnode(TV.Nodes(0))
-        Slb.Text = str(1)
-        Slbcount.Text = ""
+        Me.Invoke(Sub() Slb.Text = str(1))
+        Me.Invoke(Sub() Slbcount.Text = "")
         enablebutton(True, False)
     End Sub
 
@@ -246,10 +246,10 @@ Public Class Main
     ''' not stay next to new results.
     ''' </summary>
     Sub startscan()
-        TV.Nodes(0).Text = nodename(nodename.Length - 1)
+        changetext(TV.Nodes(0), nodename(nodename.Length - 1))
         For Each node As TreeNode In TV.Nodes(0).Nodes
-            node.Text = nodename(node.Index)
-            node.ForeColor = Color.Black
+            changetext(node, nodename(node.Index))
+            Me.Invoke(Sub() node.ForeColor = Color.Black)
         Next
 
         For Each node As TreeNode In TV.Nodes(0).Nodes
@@ -307,7 +307,7 @@ Public Class Main
     ''' </summary>
     Public Sub scan(ByVal i As Integer)
         section = nodename(i)
-        TV.Nodes(0).Nodes(i).ForeColor = Color.Blue
+        Me.Invoke(Sub() TV.Nodes(0).Nodes(i).ForeColor = Color.Blue)
         count = 0
         Try
             ' Names are lowercased before matching, so the designer's "InstallerFolder" reaches
@@ -346,7 +346,7 @@ Public Class Main
             End Select
         Catch
         End Try
-        TV.Nodes(0).Nodes(i).ForeColor = Color.Green
+        Me.Invoke(Sub() TV.Nodes(0).Nodes(i).ForeColor = Color.Green)
         changetext(TV.Nodes(0).Nodes(i), nodename(i) + " : " + CStr(count))
     End Sub
 
@@ -371,7 +371,7 @@ Public Class Main
         ' time, and l must survive LV.Items.Clear when the user filters by category.
         l.Add(item.Clone)
         additem(item)
-        Slbcount.Text = str(0).Replace("{0}", total)
+        Me.Invoke(Sub() Slbcount.Text = str(0).Replace("{0}", total))
     End Sub
 #End Region
 
@@ -385,7 +385,7 @@ Public Class Main
         Dim subkey As RegistryKey
         Dim curver, clsidstring As String
 
-        Slb.Text = software.Name
+        Me.Invoke(Sub() Slb.Text = software.Name)
         For Each filetypename As String In software.GetSubKeyNames
             subkey = software.OpenSubKey(filetypename)
             If isnodata(subkey) Then
@@ -534,7 +534,7 @@ Public Class Main
         ' Second pass over the per-user Explorer FileExts keys. There, OpenWithList keeps
         ' application names as value data, not as subkeys.
         Dim currentuser As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\FileExts")
-        Slb.Text = currentuser.Name
+        Me.Invoke(Sub() Slb.Text = currentuser.Name)
         For Each filetypename As String In currentuser.GetSubKeyNames
             subkey = currentuser.OpenSubKey(filetypename)
             If isnodata(subkey) Then
@@ -580,7 +580,7 @@ Public Class Main
 
     Public Sub scanshareddll()
         Dim shareddll As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\SharedDlls")
-        Slb.Text = shareddll.Name
+        Me.Invoke(Sub() Slb.Text = shareddll.Name)
         For Each valuename As String In shareddll.GetValueNames
             If File.Exists(valuename) = False Then
                 ' The "dword:" prefix makes backupvalue write the data without quotes. A .reg
@@ -595,7 +595,7 @@ Public Class Main
         Dim hhreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\HTML Help")
         Dim helpreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\Help")
         Dim path As String
-        Slb.Text = hhreg.Name
+        Me.Invoke(Sub() Slb.Text = hhreg.Name)
         If hhreg IsNot Nothing Then
             For Each valuename As String In hhreg.GetValueNames
                 path = hhreg.GetValue(valuename, "")
@@ -606,7 +606,7 @@ Public Class Main
                 End If
             Next
         End If
-        Slb.Text = helpreg.Name
+        Me.Invoke(Sub() Slb.Text = helpreg.Name)
         If helpreg IsNot Nothing Then
             For Each valuename As String In helpreg.GetValueNames
                 path = helpreg.GetValue(valuename, "")
@@ -619,7 +619,7 @@ Public Class Main
 
     Public Sub scanfont()
         Dim fontreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Fonts")
-        Slb.Text = fontreg.Name
+        Me.Invoke(Sub() Slb.Text = fontreg.Name)
         If fontreg Is Nothing Then Exit Sub
         Dim font As String
         For Each valuename As String In fontreg.GetValueNames
@@ -633,7 +633,7 @@ Public Class Main
     Public Sub scansound()
         Dim current, defaul As RegistryKey
         Dim apps As RegistryKey = Registry.CurrentUser.OpenSubKey("AppEvents\Schemes\Apps\.Default")
-        Slb.Text = apps.Name
+        Me.Invoke(Sub() Slb.Text = apps.Name)
         If apps Is Nothing Then Exit Sub
         Dim soundpath As String
         Dim deletethis As Boolean
@@ -684,7 +684,7 @@ Public Class Main
         ' all-users one built from sysdrive.
         Dim sd As String = sysdrive + ":\Documents and Settings\All Users\Start Menu\Programs"
         Dim startmenu As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\MenuOrder\Start Menu2\Programs")
-        Slb.Text = startmenu.Name
+        Me.Invoke(Sub() Slb.Text = startmenu.Name)
         If startmenu Is Nothing Then Exit Sub
         Dim smd As String = Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\"
         For Each value As String In startmenu.GetSubKeyNames
@@ -696,7 +696,7 @@ Public Class Main
 
     Public Sub scancodec()
         Dim codec As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Drivers32")
-        Slb.Text = codec.Name
+        Me.Invoke(Sub() Slb.Text = codec.Name)
         If codec Is Nothing Then Exit Sub
 
         Dim value As String
@@ -718,7 +718,7 @@ Public Class Main
 
     Public Sub scanunusedsoftware()
         Dim currentusersoftware As RegistryKey = Registry.CurrentUser.OpenSubKey("Software")
-        Slb.Text = currentusersoftware.Name
+        Me.Invoke(Sub() Slb.Text = currentusersoftware.Name)
         Dim key As RegistryKey
         For Each valuename As String In currentusersoftware.GetSubKeyNames
             key = currentusersoftware.OpenSubKey(valuename)
@@ -728,7 +728,7 @@ Public Class Main
         Next
 
         Dim localmachinesoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
-        Slb.Text = localmachinesoftware.Name
+        Me.Invoke(Sub() Slb.Text = localmachinesoftware.Name)
         Dim key1 As RegistryKey
         For Each valuename As String In localmachinesoftware.GetSubKeyNames
             key1 = localmachinesoftware.OpenSubKey(valuename)
@@ -740,7 +740,7 @@ Public Class Main
 
     Public Sub scanapp()
         Dim store As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
-        Slb.Text = store.Name
+        Me.Invoke(Sub() Slb.Text = store.Name)
         If store Is Nothing Then Exit Sub
         Dim subkey, commandkey, pkey As RegistryKey
         Dim value, temp, fname, dir As String
@@ -814,7 +814,7 @@ Public Class Main
 
     Public Sub scanknowndll()
         Dim known As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Session Manager\KnownDLLs")
-        Slb.Text = known.Name
+        Me.Invoke(Sub() Slb.Text = known.Name)
         If known Is Nothing Then Exit Sub
 
         ' DllDirectory gives the folder for every other entry and is itself skipped.
@@ -835,7 +835,7 @@ Public Class Main
 
     Public Sub scankeyboard()
         Dim keyboardreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Keyboard Layouts")
-        Slb.Text = keyboardreg.Name
+        Me.Invoke(Sub() Slb.Text = keyboardreg.Name)
         If keyboardreg Is Nothing Then Exit Sub
         Dim key As RegistryKey
         Dim layoutfile, valuename As String
@@ -856,7 +856,7 @@ Public Class Main
 
     Public Sub scanhistory()
         Dim regedit As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\ShellNoRoam\MUICache")
-        Slb.Text = regedit.Name
+        Me.Invoke(Sub() Slb.Text = regedit.Name)
         If regedit Is Nothing Then Exit Sub
         Dim path As String
         For Each valuename As String In regedit.GetValueNames
@@ -871,7 +871,7 @@ Public Class Main
         Dim openwith, subkey As RegistryKey
         Dim valuedata As String
         openwith = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU")
-        Slb.Text = openwith.Name
+        Me.Invoke(Sub() Slb.Text = openwith.Name)
         For Each subkeyname As String In openwith.GetSubKeyNames
             subkey = openwith.OpenSubKey(subkeyname)
             For Each valuename As String In subkey.GetValueNames
@@ -889,7 +889,7 @@ Public Class Main
 
     Public Sub scaninsdir()
         Dim insdir As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Installer\Folders")
-        Slb.Text = insdir.Name
+        Me.Invoke(Sub() Slb.Text = insdir.Name)
         If insdir Is Nothing Then Exit Sub
         Dim temp As String
         For Each valuename As String In insdir.GetValueNames
@@ -909,7 +909,7 @@ Public Class Main
         Dim com As RegistryKey = Registry.ClassesRoot.OpenSubKey("TypeLib")
         Dim clsid As RegistryKey = Registry.ClassesRoot.OpenSubKey("CLSID")
         Dim interfacee As RegistryKey = software.OpenSubKey("Interface")
-        Slb.Text = clsid.Name
+        Me.Invoke(Sub() Slb.Text = clsid.Name)
         Dim pkey As RegistryKey
         Dim value, pathfile As String
         For Each clsidname As String In clsid.GetSubKeyNames
@@ -1006,7 +1006,7 @@ Public Class Main
         Next
 
         Dim subsubkey As RegistryKey
-        Slb.Text = com.Name
+        Me.Invoke(Sub() Slb.Text = com.Name)
         For Each subkeyname As String In com.GetSubKeyNames
             app = com.OpenSubKey(subkeyname)
             For Each subsubkeyname As String In app.GetSubKeyNames
@@ -1040,7 +1040,7 @@ Public Class Main
             Next
         Next
 
-        Slb.Text = interfacee.Name
+        Me.Invoke(Sub() Slb.Text = interfacee.Name)
         For Each subkeyname As String In interfacee.GetSubKeyNames
             app = interfacee.OpenSubKey(subkeyname)
             For Each subsubkeyname As String In app.GetSubKeyNames
@@ -1077,13 +1077,13 @@ Public Class Main
     Public Sub scanpath()
         Dim software As RegistryKey = Registry.CurrentUser.OpenSubKey("software")
         For Each subsoftware As String In software.GetSubKeyNames
-            Slb.Text = software.Name + "\" + subsoftware
+            Me.Invoke(Sub() Slb.Text = software.Name + "\" + subsoftware)
             scanpathkey(software.OpenSubKey(subsoftware))
         Next
 
         software = Registry.LocalMachine.OpenSubKey("software")
         For Each subsoftware As String In software.GetSubKeyNames
-            Slb.Text = software.Name + "\" + subsoftware
+            Me.Invoke(Sub() Slb.Text = software.Name + "\" + subsoftware)
             scanpathkey(software.OpenSubKey(subsoftware))
         Next
     End Sub
