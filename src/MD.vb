@@ -102,16 +102,14 @@ Module MD
         Return pos > 0 AndAlso IsNumeric(value.Substring(pos + 1)) AndAlso File.Exists(value.Remove(pos))
     End Function
 
-    ''' <summary>
-    ''' The hive of a full key name, HKCR, HKCU and HKLM included.
-    ''' </summary>
+    ' the hive of a full key name
     Public Function gethive(ByVal key As String) As RegistryKey
         Select Case key.Split("\")(0).ToUpper
-            Case "HKEY_CLASSES_ROOT", "HKCR"
+            Case "HKEY_CLASSES_ROOT"
                 Return Registry.ClassesRoot
-            Case "HKEY_CURRENT_USER", "HKCU"
+            Case "HKEY_CURRENT_USER"
                 Return Registry.CurrentUser
-            Case "HKEY_LOCAL_MACHINE", "HKLM"
+            Case "HKEY_LOCAL_MACHINE"
                 Return Registry.LocalMachine
         End Select
         Return Nothing

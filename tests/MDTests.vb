@@ -27,8 +27,8 @@ Public Class MDTests
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\MDTest")
         Assert.True(existvalue(key, "blockontsnoninstallmode"))
         Assert.False(isnodata(key))
-        delkeytree("HKCU\Software\MDTest")
-        delkeytree("HKCU\Software\MDTest")
+        delkeytree("hkey_current_user\Software\MDTest")
+        delkeytree("hkey_current_user\Software\MDTest")
         delvalue("HKEY_CURRENT_USER\Software\MDTest", "gone")
         Assert.False(keyexists("HKEY_CURRENT_USER\Software\MDTest"))
     End Sub
