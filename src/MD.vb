@@ -177,4 +177,16 @@ Module MD
         regedit.Close()
         Shell("regedit.exe", AppWinStyle.NormalFocus)
     End Sub
+
+    ''' <summary>
+    ''' A new row with the same subitem texts. Mono's Clone leaves the copy's subitems with the
+    ''' original row, and a ListView then draws only the copy's first column.
+    ''' </summary>
+    Public Function copyitem(ByVal item As ListViewItem) As ListViewItem
+        Dim texts As New List(Of String)
+        For Each subitem As ListViewItem.ListViewSubItem In item.SubItems
+            texts.Add(subitem.Text)
+        Next
+        Return New ListViewItem(texts.ToArray)
+    End Function
 End Module

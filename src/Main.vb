@@ -367,9 +367,9 @@ Public Class Main
         item.SubItems.Add(valuedata)
         item.SubItems.Add(desc)
         item.SubItems.Add(deltype)
-        ' l keeps a clone while LV gets the original. A ListViewItem can sit in only one list at a
+        ' l keeps a copy while LV gets the original. A ListViewItem can sit in only one list at a
         ' time, and l must survive LV.Items.Clear when the user filters by category.
-        l.Add(item.Clone)
+        l.Add(copyitem(item))
         additem(item)
         Me.Invoke(Sub() Slbcount.Text = str(0).Replace("{0}", total))
     End Sub
@@ -1177,7 +1177,7 @@ Public Class Main
                 total = 0
                 l.Clear()
                 For Each subitem As ListViewItem In LV.Items
-                    l.Add(subitem.Clone)
+                    l.Add(copyitem(subitem))
                     total += 1
                 Next
                 TV.Nodes(0).Text = nodename(nodename.Length - 1) + " : " + CStr(total)

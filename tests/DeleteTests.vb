@@ -39,6 +39,10 @@ Public Class DeleteTests
         Assert.Null(getvalue(shareddlls, "/nowhere/deltest.dll"))
         Assert.Equal(count - 3, form.LV.Items.Count)
         Assert.Equal("Tất cả : " & count - 3, form.TV.Nodes(0).Text)
+        ' the rows kept for the categories draw all their columns
+        form.TV.SelectedNode = form.TV.Nodes(0).Nodes(0)
+        form.TV.SelectedNode = form.TV.Nodes(0)
+        Assert.All(form.LV.Items.Cast(Of ListViewItem), Sub(item) Assert.Equal(item.Bounds.Y, item.SubItems(4).Bounds.Y))
 
         Dim backup As String = Directory.GetFiles(backups).Single
         Assert.Matches("^\d{12}\.reg$", Path.GetFileName(backup))

@@ -44,6 +44,9 @@ Public Class ScanTests
         Assert.All(rows(form), Sub(r) Assert.StartsWith("Phông chữ|", r))
         form.TV.SelectedNode = form.TV.Nodes(0)
         Assert.Equal(all, form.LV.Items.Count)
+        ' a row draws a column where its subitem lies: in the row's own line
+        Application.DoEvents()
+        Assert.All(form.LV.Items.Cast(Of ListViewItem), Sub(item) Assert.Equal(item.Bounds.Y, item.SubItems(4).Bounds.Y))
 
         form.LV.GetType.GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.LV, {New ColumnClickEventArgs(1)})
         Dim keys As List(Of String) = form.LV.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToList
