@@ -43,15 +43,15 @@ Module MD
     ''' </summary>
     Public Function loadgeneralword() As String()
         Dim words As New List(Of String)
-        Dim sr As StreamReader = File.OpenText(curdir + "\Language\" + language + ".txt")
-        While sr.ReadLine.ToUpper <> "[GENERAL]"
-        End While
-        Dim line As String = sr.ReadLine
-        While line IsNot Nothing AndAlso line.StartsWith("[") = False
-            words.Add(line.Replace("{ENTER}", xd))
-            line = sr.ReadLine
-        End While
-        sr.Close()
+        Using sr As StreamReader = File.OpenText(curdir + "\Language\" + language + ".txt")
+            While sr.ReadLine.ToUpper <> "[GENERAL]"
+            End While
+            Dim line As String = sr.ReadLine
+            While line IsNot Nothing AndAlso line.StartsWith("[") = False
+                words.Add(line.Replace("{ENTER}", xd))
+                line = sr.ReadLine
+            End While
+        End Using
         Return words.ToArray
     End Function
 

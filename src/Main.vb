@@ -71,69 +71,68 @@ Public Class Main
     ''' buttons. A missing or extra line shifts every text after it.
     ''' </summary>
     Public Sub loadlanguage()
-        Dim sr As StreamReader = File.OpenText(curdir + "\Language\" + language + ".txt")
-        ' If the header is never found, ReadLine returns Nothing and ToUpper throws. The exception
-        ' is shown by Main_Load, and the remaining texts stay in Vietnamese.
-        While sr.ReadLine.ToUpper <> "[REGISTRY CLEANER]"
-        End While
-        sr.ReadLine() '# new section_name Registry Cleaner 
+        Using sr As StreamReader = File.OpenText(curdir + "\Language\" + language + ".txt")
+            ' If the header is never found, ReadLine returns Nothing and ToUpper throws. The exception
+            ' is shown by Main_Load, and the remaining texts stay in Vietnamese.
+            While sr.ReadLine.ToUpper <> "[REGISTRY CLEANER]"
+            End While
+            sr.ReadLine() '# new section_name Registry Cleaner 
 
-        ' The array is of Object, so .text is bound late. This lets ToolStripItem and TreeNode
-        ' entries share one loop.
-        For Each obj In { _
-        Butregistry, Butprivacy, Butscan, Butrestore, CMS.Items(0), TV.Nodes(0)}
-            obj.text = sr.ReadLine.Replace("{ENTER}", xd)
-        Next
-        For i As Integer = 0 To TV.Nodes(0).Nodes.Count - 1
-            TV.Nodes(0).Nodes(i).Text = sr.ReadLine.Replace("{ENTER}", xd)
-        Next
-        ' Only columns 0 to 3 come from the file. Column 4 takes s(20) further down.
-        For i = 0 To 3
-            LV.Columns(i).Text = sr.ReadLine.Replace("{ENTER}", xd)
-        Next
-        For i = 0 To str.Length - 1
-            str(i) = sr.ReadLine.Replace("{ENTER}", xd)
-        Next
-        For i = 0 To ds.Length - 1
-            ds(i) = sr.ReadLine.Replace("{ENTER}", xd)
-        Next
-
-        Dim s As String() = loadgeneralword()
-        With Restore
-            For Each obj In {.LV.Columns(1), .LV.Columns(2), .Label1}
-                obj.Text = sr.ReadLine.Replace("{ENTER}", xd)
+            ' The array is of Object, so .text is bound late. This lets ToolStripItem and TreeNode
+            ' entries share one loop.
+            For Each obj In { _
+            Butregistry, Butprivacy, Butscan, Butrestore, CMS.Items(0), TV.Nodes(0)}
+                obj.text = sr.ReadLine.Replace("{ENTER}", xd)
             Next
-            .LV.Columns(0).Text = s(1)
-            .Butdel.Text = s(6)
-            .Butok.Text = Butrestore.Text
-        End With
-
-        TP1.Text = sr.ReadLine.Replace("{ENTER}", xd)
-        For Each node As TreeNode In TVprivacy.Nodes
-            node.Text = sr.ReadLine.Replace("{ENTER}", xd)
-            For Each subnode As TreeNode In node.Nodes
-                subnode.Text = sr.ReadLine.Replace("{ENTER}", xd)
+            For i As Integer = 0 To TV.Nodes(0).Nodes.Count - 1
+                TV.Nodes(0).Nodes(i).Text = sr.ReadLine.Replace("{ENTER}", xd)
             Next
-        Next
+            ' Only columns 0 to 3 come from the file. Column 4 takes s(20) further down.
+            For i = 0 To 3
+                LV.Columns(i).Text = sr.ReadLine.Replace("{ENTER}", xd)
+            Next
+            For i = 0 To str.Length - 1
+                str(i) = sr.ReadLine.Replace("{ENTER}", xd)
+            Next
+            For i = 0 To ds.Length - 1
+                ds(i) = sr.ReadLine.Replace("{ENTER}", xd)
+            Next
 
-        Butclean.Text = sr.ReadLine.Replace("{ENTER}", xd)
-        Butenable.Text = sr.ReadLine.Replace("{ENTER}", xd)
-        Butdisable.Text = sr.ReadLine.Replace("{ENTER}", xd)
+            Dim s As String() = loadgeneralword()
+            With Restore
+                For Each obj In {.LV.Columns(1), .LV.Columns(2), .Label1}
+                    obj.Text = sr.ReadLine.Replace("{ENTER}", xd)
+                Next
+                .LV.Columns(0).Text = s(1)
+                .Butdel.Text = s(6)
+                .Butok.Text = Butrestore.Text
+            End With
 
-        sr.Close()
+            TP1.Text = sr.ReadLine.Replace("{ENTER}", xd)
+            For Each node As TreeNode In TVprivacy.Nodes
+                node.Text = sr.ReadLine.Replace("{ENTER}", xd)
+                For Each subnode As TreeNode In node.Nodes
+                    subnode.Text = sr.ReadLine.Replace("{ENTER}", xd)
+                Next
+            Next
 
-        Butstop.Text = s(21)
-        Butdel.Text = s(6)
-        Butslall.Text = s(7)
-        Butslnone.Text = s(8)
-        LV.Columns(4).Text = s(20)
+            Butclean.Text = sr.ReadLine.Replace("{ENTER}", xd)
+            Butenable.Text = sr.ReadLine.Replace("{ENTER}", xd)
+            Butdisable.Text = sr.ReadLine.Replace("{ENTER}", xd)
 
-        LVbho.Columns(0).Text = s(0)
-        LVbho.Columns(1).Text = s(18)
+            Butstop.Text = s(21)
+            Butdel.Text = s(6)
+            Butslall.Text = s(7)
+            Butslnone.Text = s(8)
+            LV.Columns(4).Text = s(20)
 
-        Butdelbho.Text = s(6)
-        Butopenfolder.Text = s(22)
-        Butrefresh.Text = s(17)
+            LVbho.Columns(0).Text = s(0)
+            LVbho.Columns(1).Text = s(18)
+
+            Butdelbho.Text = s(6)
+            Butopenfolder.Text = s(22)
+            Butrefresh.Text = s(17)
+        End Using
     End Sub
 
     ''' <summary>
@@ -200,7 +199,7 @@ Public Class Main
             For Each item As ListViewItem In l
                 LV.Items.Add(item)
             Next
-        ElseIf e.Node.ForeColor = Color.Green Then
+        ElseIf e.Node.ForeColor = Color.Green Or e.Node.ForeColor = Color.Red Then
             Dim pos As Integer = TV.SelectedNode.Text.IndexOf(":")
             ' The node text has the form "name : count". Remove(pos - 1) drops the space before
             ' the colon as well. For example, "Font : 3" gives pos = 5 and Remove(4) gives "Font",
@@ -309,6 +308,7 @@ Public Class Main
         section = nodename(i)
         Me.Invoke(Sub() TV.Nodes(0).Nodes(i).ForeColor = Color.Blue)
         count = 0
+        Dim done As Color = Color.Green
         Try
             ' Names are lowercased before matching, so the designer's "InstallerFolder" reaches
             ' the "installerfolder" case.
@@ -345,8 +345,10 @@ Public Class Main
                     scaninsdir()
             End Select
         Catch
+            ' a scanner that stops part way is marked red, and its rows are still listed
+            done = Color.Red
         End Try
-        Me.Invoke(Sub() TV.Nodes(0).Nodes(i).ForeColor = Color.Green)
+        Me.Invoke(Sub() TV.Nodes(0).Nodes(i).ForeColor = done)
         changetext(TV.Nodes(0).Nodes(i), nodename(i) + " : " + CStr(count))
     End Sub
 
@@ -595,8 +597,8 @@ Public Class Main
         Dim hhreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\HTML Help")
         Dim helpreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\Help")
         Dim path As String
-        Me.Invoke(Sub() Slb.Text = hhreg.Name)
         If hhreg IsNot Nothing Then
+            Me.Invoke(Sub() Slb.Text = hhreg.Name)
             For Each valuename As String In hhreg.GetValueNames
                 path = hhreg.GetValue(valuename, "")
                 ' The value name is the help file name and the data is its folder, so both are
@@ -606,8 +608,8 @@ Public Class Main
                 End If
             Next
         End If
-        Me.Invoke(Sub() Slb.Text = helpreg.Name)
         If helpreg IsNot Nothing Then
+            Me.Invoke(Sub() Slb.Text = helpreg.Name)
             For Each valuename As String In helpreg.GetValueNames
                 path = helpreg.GetValue(valuename, "")
                 If File.Exists(path + "\" + valuename) = False Then
@@ -619,8 +621,8 @@ Public Class Main
 
     Public Sub scanfont()
         Dim fontreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Fonts")
-        Me.Invoke(Sub() Slb.Text = fontreg.Name)
         If fontreg Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = fontreg.Name)
         Dim font As String
         For Each valuename As String In fontreg.GetValueNames
             font = fontreg.GetValue(valuename, "")
@@ -633,8 +635,8 @@ Public Class Main
     Public Sub scansound()
         Dim current, defaul As RegistryKey
         Dim apps As RegistryKey = Registry.CurrentUser.OpenSubKey("AppEvents\Schemes\Apps\.Default")
-        Me.Invoke(Sub() Slb.Text = apps.Name)
         If apps Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = apps.Name)
         Dim soundpath As String
         Dim deletethis As Boolean
         For Each appname As String In apps.GetSubKeyNames
@@ -684,8 +686,8 @@ Public Class Main
         ' all-users one built from sysdrive.
         Dim sd As String = sysdrive + ":\Documents and Settings\All Users\Start Menu\Programs"
         Dim startmenu As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\MenuOrder\Start Menu2\Programs")
-        Me.Invoke(Sub() Slb.Text = startmenu.Name)
         If startmenu Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = startmenu.Name)
         Dim smd As String = Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\"
         For Each value As String In startmenu.GetSubKeyNames
             If Directory.Exists(smd + value) = False And Directory.Exists(sd + "\" + value) = False Then
@@ -696,8 +698,8 @@ Public Class Main
 
     Public Sub scancodec()
         Dim codec As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Drivers32")
-        Me.Invoke(Sub() Slb.Text = codec.Name)
         If codec Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = codec.Name)
 
         Dim value As String
         For Each valuename As String In codec.GetValueNames
@@ -705,12 +707,13 @@ Public Class Main
             If value = "" Then
                 additem(codec.Name, valuename, "", ds(0), "value")
             Else
-                ' Bare driver file names are resolved against sysdir.
+                ' Bare driver file names are resolved against sysdir. The row keeps the stored
+                ' data, which the backup writes back.
                 If value.Contains("\") = False Then
                     value = sysdir + "\" + value
                 End If
                 If File.Exists(value) = False Then
-                    additem(codec.Name, valuename, value, ds(2), "value")
+                    additem(codec.Name, valuename, codec.GetValue(valuename), ds(2), "value")
                 End If
             End If
         Next
@@ -740,8 +743,8 @@ Public Class Main
 
     Public Sub scanapp()
         Dim store As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
-        Me.Invoke(Sub() Slb.Text = store.Name)
         If store Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = store.Name)
         Dim subkey, commandkey, pkey As RegistryKey
         Dim value, temp, fname, dir As String
         Dim applications, apps As RegistryKey
@@ -814,8 +817,8 @@ Public Class Main
 
     Public Sub scanknowndll()
         Dim known As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Session Manager\KnownDLLs")
-        Me.Invoke(Sub() Slb.Text = known.Name)
         If known Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = known.Name)
 
         ' DllDirectory gives the folder for every other entry and is itself skipped.
         Dim fromdir As String = known.GetValue("DllDirectory", "")
@@ -835,8 +838,8 @@ Public Class Main
 
     Public Sub scankeyboard()
         Dim keyboardreg As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Keyboard Layouts")
-        Me.Invoke(Sub() Slb.Text = keyboardreg.Name)
         If keyboardreg Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = keyboardreg.Name)
         Dim key As RegistryKey
         Dim layoutfile, valuename As String
         For Each valuename In keyboardreg.GetSubKeyNames
@@ -856,8 +859,8 @@ Public Class Main
 
     Public Sub scanhistory()
         Dim regedit As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\ShellNoRoam\MUICache")
-        Me.Invoke(Sub() Slb.Text = regedit.Name)
         If regedit Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = regedit.Name)
         Dim path As String
         For Each valuename As String In regedit.GetValueNames
             path = getpath(valuename)
@@ -889,8 +892,8 @@ Public Class Main
 
     Public Sub scaninsdir()
         Dim insdir As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Installer\Folders")
-        Me.Invoke(Sub() Slb.Text = insdir.Name)
         If insdir Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = insdir.Name)
         Dim temp As String
         For Each valuename As String In insdir.GetValueNames
             ' The value names here are folder paths, so Directory.Exists is the test.
@@ -1158,20 +1161,23 @@ Public Class Main
                 write.WriteLine(LV.CheckedItems.Count)
                 write.WriteLine()
                 Dim item As ListViewItem
-                For Each item In LV.CheckedItems
-                    ' Each entry is exported to the backup before it is deleted, so the .reg file
-                    ' holds the state just before removal. "key" rows remove the whole tree, and
-                    ' "value" rows remove one value.
-                    If item.SubItems(5).Text = "key" Then
-                        backupkey(item.SubItems(1).Text)
-                        delkeytree(item.SubItems(1).Text)
-                    Else
-                        backupvalue(item.SubItems(1).Text, item.SubItems(2).Text, item.SubItems(3).Text)
-                        delvalue(item.SubItems(1).Text, item.SubItems(2).Text)
-                    End If
-                    item.Remove()
-                Next
-                write.Close()
+                Try
+                    For Each item In LV.CheckedItems
+                        ' Each entry is exported to the backup before it is deleted, so the .reg file
+                        ' holds the state just before removal. "key" rows remove the whole tree, and
+                        ' "value" rows remove one value.
+                        If item.SubItems(5).Text = "key" Then
+                            backupkey(item.SubItems(1).Text)
+                            delkeytree(item.SubItems(1).Text)
+                        Else
+                            backupvalue(item.SubItems(1).Text, item.SubItems(2).Text, item.SubItems(3).Text)
+                            delvalue(item.SubItems(1).Text, item.SubItems(2).Text)
+                        End If
+                        item.Remove()
+                    Next
+                Finally
+                    write.Close()
+                End Try
                 ' l and total are rebuilt from the rows left in LV, so later filtering shows only
                 ' what was not deleted.
                 total = 0
@@ -1222,7 +1228,9 @@ Public Class Main
                 sub2 = "HKLM"
         End Select
 
-        ' Wait is True, so tmp is complete before it is read back into the backup.
+        ' Wait is True, so tmp is complete before it is read back into the backup. The last key's
+        ' tmp goes first, so a failed export adds nothing.
+        File.Delete(tmp)
         Shell("reg.exe export """ + (sub2 + sub1).Replace("""", "\""") + """ """ + tmp + """", AppWinStyle.Hide, True)
         If File.Exists(tmp) Then
             Dim lines() As String = File.ReadAllLines(tmp)
@@ -1364,7 +1372,8 @@ Public Class Main
                     yline.ForeColor = Color.Red
                 Else
                     yline = LVbho.Items.Add(sbkey.GetValue("", ""))
-                    yline.SubItems.Add(sbkey.OpenSubKey("InprocServer32").GetValue("", ""))
+                    Dim server As RegistryKey = sbkey.OpenSubKey("InprocServer32")
+                    yline.SubItems.Add(If(server Is Nothing, "", server.GetValue("", "")))
                     value = yline.SubItems(1).Text
                     If File.Exists(value) Then
                         ' The file path serves as the image key, so rows for the same file share

@@ -84,9 +84,13 @@ Public Class PrivacyTests
         form.Butenable.PerformClick()
         Assert.True(keyexists(helpers + "\" + a))
 
-        setvalue(helpers + "\{dddddddd-0000-0000-0000-000000000004}", Nothing, Nothing)
+        ' a CLSID with no server key is listed red, as a missing server file is
+        Dim d As String = "{dddddddd-0000-0000-0000-000000000004}"
+        setvalue(helpers + "\" + d, Nothing, Nothing)
+        setvalue("HKEY_CLASSES_ROOT\CLSID\" + d, "", "Helper D")
         form.Butrefresh.PerformClick()
         Assert.Equal(4, form.LVbho.Items.Count)
+        Assert.Contains("Helper D||" + d + "|True|True", helperrows(form))
 
         form.LVbho.FindItemWithText("Helper A").Selected = True
         form.LVbho.FindItemWithText("Helper B").Selected = True

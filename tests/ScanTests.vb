@@ -20,6 +20,8 @@ Public Class ScanTests
 
     <Fact>
     Public Sub scan_lists_each_invalid_entry_under_its_category()
+        ' the scan thread reaches the controls through Invoke, as Windows requires
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim form As Main = openmain()
         scan(form)
         Dim found As List(Of String) = rows(form)
