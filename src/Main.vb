@@ -76,7 +76,7 @@ Public Class Main
             ' is shown by Main_Load, and the remaining texts stay in Vietnamese.
             While sr.ReadLine.ToUpper <> "[REGISTRY CLEANER]"
             End While
-            sr.ReadLine() '# new section_name Registry Cleaner 
+            sr.ReadLine() ' the section's own title line
 
             ' The array is of Object, so .text is bound late. This lets ToolStripItem and TreeNode
             ' entries share one loop.
@@ -142,7 +142,7 @@ Public Class Main
     ''' </summary>
     Dim nodename(15) As String
     Public Sub detectnodename()
-        '15 is HINT (all)
+        ' the last entry holds the root's text
         nodename(nodename.Length - 1) = TV.Nodes(0).Text
         For i = 0 To nodename.Length - 2
             nodename(i) = TV.Nodes(0).Nodes(i).Text
@@ -195,7 +195,7 @@ Public Class Main
 
     Private Sub TV_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TV.AfterSelect
         LV.Items.Clear()
-        If e.Node.Name = "all" Then '..and also known as 'SELECT ALL'
+        If e.Node.Name = "all" Then
             For Each item As ListViewItem In l
                 LV.Items.Add(item)
             Next
@@ -353,7 +353,6 @@ Public Class Main
     End Sub
 
 
-#Region "+ fullstage additem +"
     ''' <summary>
     ''' Subitem layout relied on by Butdel_Click and Gotokey: 0 section, 1 full key path, 2 value
     ''' name, 3 data, 4 description, 5 "key" or "value". LV has only five columns, so subitem 5 is
@@ -375,7 +374,6 @@ Public Class Main
         additem(item)
         Me.Invoke(Sub() Slbcount.Text = str(0).Replace("{0}", total))
     End Sub
-#End Region
 
     Public Sub scanfiletype()
         Dim software As RegistryKey = Registry.ClassesRoot
