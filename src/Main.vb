@@ -376,18 +376,18 @@ Public Class Main
     End Sub
 
     Public Sub scanfiletype()
-        Dim software As RegistryKey = Registry.ClassesRoot
+        Dim classesroot As RegistryKey = Registry.ClassesRoot
         Dim clsid As RegistryKey = Registry.ClassesRoot.OpenSubKey("CLSID")
-        Dim application As RegistryKey = software.OpenSubKey("Applications")
+        Dim application As RegistryKey = classesroot.OpenSubKey("Applications")
         ' This is a snapshot of HKCR\Applications names, used to test every OpenWithList entry in
         ' both passes.
         Dim appname() As String = application.GetSubKeyNames
         Dim subkey As RegistryKey
-        Dim curver, clsidstring As String
+        Dim curver, value As String
 
-        Me.Invoke(Sub() Slb.Text = software.Name)
-        For Each filetypename As String In software.GetSubKeyNames
-            subkey = software.OpenSubKey(filetypename)
+        Me.Invoke(Sub() Slb.Text = classesroot.Name)
+        For Each filetypename As String In classesroot.GetSubKeyNames
+            subkey = classesroot.OpenSubKey(filetypename)
             If isnodata(subkey) Then
                 additem(subkey.Name, "", "", ds(0), "key")
                 Continue For
@@ -396,13 +396,13 @@ Public Class Main
             '.xxx & xxxx_auto_file split
             If filetypename(0) = "." Then '.xxx section
                 '(default) value
-                Dim dv = subkey.GetValue("", "")
+                Dim progid As String = subkey.GetValue("", "")
                 ' An empty default value means there is no ProgID to check. A ProgID with no HKCR
                 ' key flags the whole extension key and skips its other checks, since deleting
                 ' that key removes them too.
-                If CStr(dv).Length > 0 Then
-                    If software.OpenSubKey(dv) Is Nothing Then
-                        additem(subkey.Name, "", dv, ds(2), "key")
+                If progid.Length > 0 Then
+                    If classesroot.OpenSubKey(progid) Is Nothing Then
+                        additem(subkey.Name, "", progid, ds(2), "key")
                         Continue For
                     End If
                 End If
@@ -413,9 +413,9 @@ Public Class Main
                     If OpenWithList.GetSubKeyNames.Length = 0 Then
                         additem(OpenWithList.Name, "", "", ds(1).Replace("{0}", "OpenWithList"), "key")
                     Else
-                        For Each appmini As String In OpenWithList.GetSubKeyNames
-                            If existstring(appname, appmini) = False Then
-                                additem(OpenWithList.Name + "\" + appmini, "", "", ds(3).Replace("{0}", appmini), "key")
+                        For Each app As String In OpenWithList.GetSubKeyNames
+                            If existstring(appname, app) = False Then
+                                additem(OpenWithList.Name + "\" + app, "", "", ds(3).Replace("{0}", app), "key")
                             End If
                         Next
                     End If
@@ -428,7 +428,7 @@ Public Class Main
                         additem(OpenWithProgids.Name, "", "", ds(1).Replace("{0}", "OpenWithProgids"), "key")
                     Else
                         For Each valuename As String In OpenWithProgids.GetValueNames
-                            If software.OpenSubKey(valuename) Is Nothing Then
+                            If classesroot.OpenSubKey(valuename) Is Nothing Then
                                 additem(OpenWithProgids.Name, valuename, "", ds(3).Replace("{0}", valuename), "value")
                             End If
                         Next
@@ -438,11 +438,11 @@ Public Class Main
                 'PersistentHandler
                 Dim PersistentHandler As RegistryKey = subkey.OpenSubKey("PersistentHandler")
                 If PersistentHandler IsNot Nothing Then
-                    clsidstring = PersistentHandler.GetValue("", "")
-                    If clsidstring = "" Then
+                    value = PersistentHandler.GetValue("", "")
+                    If value = "" Then
                         additem(PersistentHandler.Name, "", "", ds(1).Replace("{0}", "PersistentHandler"), "key")
                     Else
-                        If clsid.OpenSubKey(clsidstring) Is Nothing Then
+                        If clsid.OpenSubKey(value) Is Nothing Then
                             additem(PersistentHandler.Name, "", "", ds(3).Replace("{0}", "PersistentHandler"), "key")
                         End If
                     End If
@@ -452,16 +452,16 @@ Public Class Main
             'DefaultIcon
             Dim DefaultIcon As RegistryKey = subkey.OpenSubKey("DefaultIcon")
             If DefaultIcon IsNot Nothing Then
-                clsidstring = DefaultIcon.GetValue("", "")
-                If clsidstring = "" Then
+                value = DefaultIcon.GetValue("", "")
+                If value = "" Then
                     additem(DefaultIcon.Name, "", "", ds(1).Replace("{0}", "DefaultIcon"), "key")
                 Else
-                    Dim temp As String = getpath(clsidstring)
+                    Dim path As String = getpath(value)
                     ' An empty result from getpath means no path could be taken from the value,
                     ' and no existence test is made.
-                    If temp.Length > 0 Then
-                        If File.Exists(temp) = False Then
-                            additem(DefaultIcon.Name, "", clsidstring, ds(3).Replace("{0}", "DefaultIcon"), "key")
+                    If path.Length > 0 Then
+                        If File.Exists(path) = False Then
+                            additem(DefaultIcon.Name, "", value, ds(3).Replace("{0}", "DefaultIcon"), "key")
                         End If
                     End If
                 End If
@@ -473,15 +473,15 @@ Public Class Main
                     additem(shell.Name, "", "", ds(1).Replace("{0}", "Shell"), "key")
                 Else
                     For Each shellname As String In shell.GetSubKeyNames
-                        Dim temp As RegistryKey = shell.OpenSubKey(shellname)
-                        If isnodata(temp) Then
-                            additem(temp.Name, "", "", ds(1).Replace("{0}", shellname), "key")
+                        Dim verb As RegistryKey = shell.OpenSubKey(shellname)
+                        If isnodata(verb) Then
+                            additem(verb.Name, "", "", ds(1).Replace("{0}", shellname), "key")
                             Continue For
                         End If
 
-                        Dim command As RegistryKey = temp.OpenSubKey("command")
+                        Dim command As RegistryKey = verb.OpenSubKey("command")
                         If command Is Nothing Then
-                            additem(temp.Name, "", "", ds(1).Replace("{0}", "Command"), "key")
+                            additem(verb.Name, "", "", ds(1).Replace("{0}", "Command"), "key")
                             Continue For
                         End If
 
@@ -490,13 +490,13 @@ Public Class Main
                             Continue For
                         End If
 
-                        clsidstring = command.GetValue("", "")
-                        Dim tmp As String = getpath(clsidstring)
-                        If tmp.Length > 0 Then
+                        value = command.GetValue("", "")
+                        Dim path As String = getpath(value)
+                        If path.Length > 0 Then
                             ' A shell command may point at a folder, so both File and Directory
                             ' must be missing before it is flagged.
-                            If File.Exists(tmp) = False And Directory.Exists(tmp) = False Then
-                                additem(command.Name, "", clsidstring, ds(3).Replace("{0}", "Command"), "key")
+                            If File.Exists(path) = False And Directory.Exists(path) = False Then
+                                additem(command.Name, "", value, ds(3).Replace("{0}", "Command"), "key")
                             End If
                         End If
                     Next
@@ -509,7 +509,7 @@ Public Class Main
                 If curver = "" Then
                     additem(curverreg.Name, "", "", ds(1).Replace("{0}", "Curver"), "key")
                 Else
-                    If software.OpenSubKey(curver) Is Nothing Then
+                    If classesroot.OpenSubKey(curver) Is Nothing Then
                         additem(curverreg.Name, "", curver, ds(3).Replace("{0}", "Curver"), "key")
                     End If
                 End If
@@ -518,12 +518,12 @@ Public Class Main
             'CLSID
             Dim clsidfile As RegistryKey = subkey.OpenSubKey("CLSID")
             If clsidfile IsNot Nothing Then
-                clsidstring = clsidfile.GetValue("", "")
-                If clsidstring = "" Then
+                value = clsidfile.GetValue("", "")
+                If value = "" Then
                     additem(clsidfile.Name, "", "", ds(1).Replace("{0}", "CLSID"), "key")
                 Else
-                    If clsid.OpenSubKey(clsidstring) Is Nothing Then
-                        additem(clsidfile.Name, "", clsidstring, ds(3).Replace("{0}", "CLSID"), "key")
+                    If clsid.OpenSubKey(value) Is Nothing Then
+                        additem(clsidfile.Name, "", value, ds(3).Replace("{0}", "CLSID"), "key")
                     End If
                 End If
             End If
@@ -568,7 +568,7 @@ Public Class Main
                     additem(OpenWithProgids.Name, "", "", ds(1).Replace("{0}", "OpenWithProgids"), "key")
                 Else
                     For Each valuename As String In OpenWithProgids.GetValueNames
-                        If software.OpenSubKey(valuename) Is Nothing Then
+                        If classesroot.OpenSubKey(valuename) Is Nothing Then
                             additem(OpenWithProgids.Name, valuename, "", ds(3).Replace("{0}", valuename), "value")
                         End If
                     Next
@@ -631,7 +631,7 @@ Public Class Main
     End Sub
 
     Public Sub scansound()
-        Dim current, defaul As RegistryKey
+        Dim current, defaultkey As RegistryKey
         Dim apps As RegistryKey = Registry.CurrentUser.OpenSubKey("AppEvents\Schemes\Apps\.Default")
         If apps Is Nothing Then Exit Sub
         Me.Invoke(Sub() Slb.Text = apps.Name)
@@ -658,11 +658,11 @@ Public Class Main
                     End If
                 End If
             End If
-            defaul = apps.OpenSubKey(appname + "\.Default")
-            If defaul IsNot Nothing Then
-                soundpath = defaul.GetValue("", "")
+            defaultkey = apps.OpenSubKey(appname + "\.Default")
+            If defaultkey IsNot Nothing Then
+                soundpath = defaultkey.GetValue("", "")
                 If soundpath = "" Then
-                    additem(defaul.Name, "", soundpath, ds(0), "key")
+                    additem(defaultkey.Name, "", soundpath, ds(0), "key")
                 Else
                     deletethis = False
                     If soundpath.Contains("\") = False Then
@@ -672,7 +672,7 @@ Public Class Main
                         If File.Exists(soundpath) = False Then deletethis = True
                     End If
                     If deletethis Then
-                        additem(defaul.Name, "", soundpath, ds(2), "key")
+                        additem(defaultkey.Name, "", soundpath, ds(2), "key")
                     End If
                 End If
             End If
@@ -687,9 +687,9 @@ Public Class Main
         If startmenu Is Nothing Then Exit Sub
         Me.Invoke(Sub() Slb.Text = startmenu.Name)
         Dim smd As String = Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\"
-        For Each value As String In startmenu.GetSubKeyNames
-            If Directory.Exists(smd + value) = False And Directory.Exists(sd + "\" + value) = False Then
-                additem(startmenu.Name + "\" + value, "", "", ds(2), "key")
+        For Each folder As String In startmenu.GetSubKeyNames
+            If Directory.Exists(smd + folder) = False And Directory.Exists(sd + "\" + folder) = False Then
+                additem(startmenu.Name + "\" + folder, "", "", ds(2), "key")
             End If
         Next
     End Sub
@@ -721,8 +721,8 @@ Public Class Main
         Dim currentusersoftware As RegistryKey = Registry.CurrentUser.OpenSubKey("Software")
         Me.Invoke(Sub() Slb.Text = currentusersoftware.Name)
         Dim key As RegistryKey
-        For Each valuename As String In currentusersoftware.GetSubKeyNames
-            key = currentusersoftware.OpenSubKey(valuename)
+        For Each subkeyname As String In currentusersoftware.GetSubKeyNames
+            key = currentusersoftware.OpenSubKey(subkeyname)
             If isnodata(key) Then
                 additem(key.Name, "", "", ds(0), "key")
             End If
@@ -730,48 +730,47 @@ Public Class Main
 
         Dim localmachinesoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
         Me.Invoke(Sub() Slb.Text = localmachinesoftware.Name)
-        Dim key1 As RegistryKey
-        For Each valuename As String In localmachinesoftware.GetSubKeyNames
-            key1 = localmachinesoftware.OpenSubKey(valuename)
-            If isnodata(key1) Then
-                additem(key1.Name, "", "", ds(0), "key")
+        For Each subkeyname As String In localmachinesoftware.GetSubKeyNames
+            key = localmachinesoftware.OpenSubKey(subkeyname)
+            If isnodata(key) Then
+                additem(key.Name, "", "", ds(0), "key")
             End If
         Next
     End Sub
 
     Public Sub scanapp()
-        Dim store As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
-        If store Is Nothing Then Exit Sub
-        Me.Invoke(Sub() Slb.Text = store.Name)
-        Dim subkey, commandkey, pkey As RegistryKey
-        Dim value, temp, fname, dir As String
-        Dim applications, apps As RegistryKey
+        Dim apppaths As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths")
+        If apppaths Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = apppaths.Name)
+        Dim subkey, commandkey, shell As RegistryKey
+        Dim value, path, command As String
+        Dim app, apps As RegistryKey
 
-        For Each appname In store.GetSubKeyNames
-            applications = store.OpenSubKey(appname)
-            If isnodata(applications) Then
-                additem(applications.Name, "", "", ds(0), "key")
+        For Each appname In apppaths.GetSubKeyNames
+            app = apppaths.OpenSubKey(appname)
+            If isnodata(app) Then
+                additem(app.Name, "", "", ds(0), "key")
                 Continue For
             End If
 
             ' App Paths entries carrying either of these values are skipped entirely.
-            If existvalue(applications, "BlockOnTSNonInstallMode") Or existvalue(applications, "RunAsOnNonAdminInstall") Then
+            If existvalue(app, "BlockOnTSNonInstallMode") Or existvalue(app, "RunAsOnNonAdminInstall") Then
                 Continue For
             End If
-            value = applications.GetValue("", "")
+            value = app.GetValue("", "")
             If value = "" Then
-                additem(applications.Name, "", "", ds(0), "key")
+                additem(app.Name, "", "", ds(0), "key")
             Else
-                temp = getpath(value)
+                path = getpath(value)
                 ' With no path from getpath, the value is taken as a bare file name and must exist
                 ' in windir or sysdir.
-                If temp = "" Then
+                If path = "" Then
                     If File.Exists(windir + "\" + value) = False And File.Exists(sysdir + "\" + value) = False Then
-                        additem(applications.Name, "", value, ds(2), "key")
+                        additem(app.Name, "", value, ds(2), "key")
                     End If
                 Else
-                    If File.Exists(temp) = False Then
-                        additem(applications.Name, "", value, ds(2), "key")
+                    If File.Exists(path) = False Then
+                        additem(app.Name, "", value, ds(2), "key")
                     End If
                 End If
             End If
@@ -779,14 +778,14 @@ Public Class Main
 
         apps = Registry.ClassesRoot.OpenSubKey("Applications")
         For Each appname As String In apps.GetSubKeyNames
-            applications = apps.OpenSubKey(appname)
-            pkey = applications.OpenSubKey("shell")
-            If pkey IsNot Nothing Then
-                If isnodata(pkey) Then
-                    additem(pkey.Name, "", "", ds(1).Replace("{0}", "Shell"), "key")
+            app = apps.OpenSubKey(appname)
+            shell = app.OpenSubKey("shell")
+            If shell IsNot Nothing Then
+                If isnodata(shell) Then
+                    additem(shell.Name, "", "", ds(1).Replace("{0}", "Shell"), "key")
                 Else
-                    For Each shellname As String In pkey.GetSubKeyNames
-                        subkey = pkey.OpenSubKey(shellname)
+                    For Each shellname As String In shell.GetSubKeyNames
+                        subkey = shell.OpenSubKey(shellname)
                         If isnodata(subkey) Then
                             additem(subkey.Name, "", "", ds(1).Replace("{0}", shellname), "key")
                             Continue For
@@ -798,11 +797,11 @@ Public Class Main
                             If commandkey.GetValue("", "") = "" Then
                                 additem(commandkey.Name, "", "", ds(1).Replace("{0}", "Command"), "key")
                             Else
-                                fname = commandkey.GetValue("", "")
-                                dir = getpath(fname)
-                                If dir.Length > 0 Then
-                                    If File.Exists(dir) = False And Directory.Exists(dir) = False Then
-                                        additem(commandkey.Name, "", fname, ds(3).Replace("{0}", "Command"), "key")
+                                command = commandkey.GetValue("", "")
+                                path = getpath(command)
+                                If path.Length > 0 Then
+                                    If File.Exists(path) = False And Directory.Exists(path) = False Then
+                                        additem(commandkey.Name, "", command, ds(3).Replace("{0}", "Command"), "key")
                                     End If
                                 End If
                             End If
@@ -839,42 +838,42 @@ Public Class Main
         If keyboardreg Is Nothing Then Exit Sub
         Me.Invoke(Sub() Slb.Text = keyboardreg.Name)
         Dim key As RegistryKey
-        Dim layoutfile, valuename As String
-        For Each valuename In keyboardreg.GetSubKeyNames
-            key = keyboardreg.OpenSubKey(valuename)
+        Dim layoutfile, layout As String
+        For Each layout In keyboardreg.GetSubKeyNames
+            key = keyboardreg.OpenSubKey(layout)
             ' GetValue returns Nothing when "Layout File" is missing. In VB, Nothing = "" is True,
             ' so a missing value is reported as empty.
             layoutfile = key.GetValue("Layout File")
             If layoutfile = "" Then
-                additem(key.Name, valuename, "", ds(0), "key")
+                additem(key.Name, layout, "", ds(0), "key")
             Else
                 If File.Exists(sysdir + "\" + layoutfile) = False Then
-                    additem(key.Name, valuename, layoutfile, ds(2), "key")
+                    additem(key.Name, layout, layoutfile, ds(2), "key")
                 End If
             End If
         Next
     End Sub
 
     Public Sub scanhistory()
-        Dim regedit As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\ShellNoRoam\MUICache")
-        If regedit Is Nothing Then Exit Sub
-        Me.Invoke(Sub() Slb.Text = regedit.Name)
+        Dim muicache As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\ShellNoRoam\MUICache")
+        If muicache Is Nothing Then Exit Sub
+        Me.Invoke(Sub() Slb.Text = muicache.Name)
         Dim path As String
-        For Each valuename As String In regedit.GetValueNames
+        For Each valuename As String In muicache.GetValueNames
             path = getpath(valuename)
             If path <> "" Then
                 If File.Exists(path) = False Then
-                    additem(regedit.Name, valuename, regedit.GetValue(valuename), ds(2), "value")
+                    additem(muicache.Name, valuename, muicache.GetValue(valuename), ds(2), "value")
                 End If
             End If
         Next
 
-        Dim openwith, subkey As RegistryKey
+        Dim opensavemru, subkey As RegistryKey
         Dim valuedata As String
-        openwith = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU")
-        Me.Invoke(Sub() Slb.Text = openwith.Name)
-        For Each subkeyname As String In openwith.GetSubKeyNames
-            subkey = openwith.OpenSubKey(subkeyname)
+        opensavemru = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU")
+        Me.Invoke(Sub() Slb.Text = opensavemru.Name)
+        For Each subkeyname As String In opensavemru.GetSubKeyNames
+            subkey = opensavemru.OpenSubKey(subkeyname)
             For Each valuename As String In subkey.GetValueNames
                 ' Only one-character value names in each OpenSaveMRU subkey are treated as file
                 ' paths. Longer names are skipped.
@@ -892,12 +891,12 @@ Public Class Main
         Dim insdir As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Installer\Folders")
         If insdir Is Nothing Then Exit Sub
         Me.Invoke(Sub() Slb.Text = insdir.Name)
-        Dim temp As String
+        Dim folder As String
         For Each valuename As String In insdir.GetValueNames
             ' The value names here are folder paths, so Directory.Exists is the test.
-            temp = getpath(valuename)
-            If temp <> "" Then
-                If Directory.Exists(temp) = False Then
+            folder = getpath(valuename)
+            If folder <> "" Then
+                If Directory.Exists(folder) = False Then
                     additem(insdir.Name, valuename, insdir.GetValue(valuename), ds(2), "value")
                 End If
             End If
@@ -905,53 +904,53 @@ Public Class Main
     End Sub
 
     Public Sub scanactivexcom()
-        Dim software As RegistryKey = Registry.ClassesRoot
-        Dim app As RegistryKey
-        Dim com As RegistryKey = Registry.ClassesRoot.OpenSubKey("TypeLib")
+        Dim classesroot As RegistryKey = Registry.ClassesRoot
+        Dim subkey As RegistryKey
+        Dim typelib As RegistryKey = Registry.ClassesRoot.OpenSubKey("TypeLib")
         Dim clsid As RegistryKey = Registry.ClassesRoot.OpenSubKey("CLSID")
-        Dim interfacee As RegistryKey = software.OpenSubKey("Interface")
+        Dim interfacereg As RegistryKey = classesroot.OpenSubKey("Interface")
         Me.Invoke(Sub() Slb.Text = clsid.Name)
-        Dim pkey As RegistryKey
+        Dim classkey As RegistryKey
         Dim value, pathfile As String
         For Each clsidname As String In clsid.GetSubKeyNames
-            pkey = clsid.OpenSubKey(clsidname)
-            For Each subkeyname As String In pkey.GetSubKeyNames
-                app = pkey.OpenSubKey(subkeyname)
+            classkey = clsid.OpenSubKey(clsidname)
+            For Each subkeyname As String In classkey.GetSubKeyNames
+                subkey = classkey.OpenSubKey(subkeyname)
                 Select Case subkeyname.ToLower
                     Case "progid", "versionindependentprogid"
-                        value = app.GetValue("", "")
+                        value = subkey.GetValue("", "")
                         If value = "" Then
-                            additem(app.Name, "", "", ds(1).Replace("{0}", subkeyname), "key")
+                            additem(subkey.Name, "", "", ds(1).Replace("{0}", subkeyname), "key")
                         Else
-                            If software.OpenSubKey(value) Is Nothing Then
-                                additem(app.Name, "", value, ds(3).Replace("{0}", subkeyname), "key")
+                            If classesroot.OpenSubKey(value) Is Nothing Then
+                                additem(subkey.Name, "", value, ds(3).Replace("{0}", subkeyname), "key")
                             End If
                         End If
                     Case "toolboxbitmap32"
-                        value = app.GetValue("", "")
+                        value = subkey.GetValue("", "")
                         If value = "" Then
-                            additem(app.Name, "", "", ds(1).Replace("{0}", "ToolboxBitmap32"), "key")
+                            additem(subkey.Name, "", "", ds(1).Replace("{0}", "ToolboxBitmap32"), "key")
                         Else
                             pathfile = getpath(value)
                             If pathfile.Length > 0 Then
                                 If File.Exists(pathfile) = False Then
-                                    additem(app.Name, "", value, ds(3).Replace("{0}", "ToolboxBitmap32"), "key")
+                                    additem(subkey.Name, "", value, ds(3).Replace("{0}", "ToolboxBitmap32"), "key")
                                 End If
                             End If
                         End If
                     Case "inprocserver32"
                         ' An InprocServer32 key with subkeys is skipped. When flagged, the row
-                        ' points at the whole CLSID key (pkey), so deleting it removes the class
-                        ' registration.
-                        If app.GetSubKeyNames.Length = 0 Then
-                            value = app.GetValue("", "")
+                        ' points at the whole CLSID key (classkey), so deleting it removes the
+                        ' class registration.
+                        If subkey.GetSubKeyNames.Length = 0 Then
+                            value = subkey.GetValue("", "")
                             If value = "" Then
-                                additem(pkey.Name, "", "", ds(1).Replace("{0}", "InprocServer32"), "key")
+                                additem(classkey.Name, "", "", ds(1).Replace("{0}", "InprocServer32"), "key")
                             Else
                                 pathfile = getpath(value)
                                 If pathfile.Length > 0 Then
                                     If File.Exists(pathfile) = False Then
-                                        additem(pkey.Name, "", value, ds(3).Replace("{0}", "InprocServer32"), "key")
+                                        additem(classkey.Name, "", value, ds(3).Replace("{0}", "InprocServer32"), "key")
                                     End If
                                 End If
                             End If
@@ -959,47 +958,47 @@ Public Class Main
                     Case "localserver32"
                         ' As with InprocServer32, the whole CLSID key is flagged, not the
                         ' LocalServer32 subkey.
-                        value = app.GetValue("", "")
+                        value = subkey.GetValue("", "")
                         If value = "" Then
-                            additem(pkey.Name, "", "", ds(1).Replace("{0}", "LocalServer32"), "key")
+                            additem(classkey.Name, "", "", ds(1).Replace("{0}", "LocalServer32"), "key")
                         Else
                             pathfile = getpath(value)
                             If pathfile.Length > 0 Then
                                 If File.Exists(pathfile) = False Then
-                                    additem(pkey.Name, "", value, ds(3).Replace("{0}", "LocalServer32"), "key")
+                                    additem(classkey.Name, "", value, ds(3).Replace("{0}", "LocalServer32"), "key")
                                 End If
                             End If
                         End If
                     Case "defaulticon"
-                        If app.GetSubKeyNames.Length = 0 Then
-                            value = app.GetValue("", "")
+                        If subkey.GetSubKeyNames.Length = 0 Then
+                            value = subkey.GetValue("", "")
                             If value = "" Then
-                                additem(app.Name, "", value, ds(1).Replace("{0}", "DefaultIcon"), "key")
+                                additem(subkey.Name, "", value, ds(1).Replace("{0}", "DefaultIcon"), "key")
                             Else
                                 pathfile = getpath(value)
                                 If pathfile.Length > 0 Then
                                     If File.Exists(pathfile) = False Then
-                                        additem(app.Name, "", value, ds(3).Replace("{0}", "DefaultIcon"), "key")
+                                        additem(subkey.Name, "", value, ds(3).Replace("{0}", "DefaultIcon"), "key")
                                     End If
                                 End If
                             End If
                         End If
                     Case "typelib"
-                        value = app.GetValue("", "")
+                        value = subkey.GetValue("", "")
                         If value = "" Then
-                            additem(app.Name, "", value, ds(1).Replace("{0}", "TypeLib"), "key")
+                            additem(subkey.Name, "", value, ds(1).Replace("{0}", "TypeLib"), "key")
                         Else
-                            If com.OpenSubKey(value) Is Nothing Then
-                                additem(app.Name, "", value, ds(3).Replace("{0}", "TypeLib"), "key")
+                            If typelib.OpenSubKey(value) Is Nothing Then
+                                additem(subkey.Name, "", value, ds(3).Replace("{0}", "TypeLib"), "key")
                             End If
                         End If
                     Case "persistenthandler"
-                        value = app.GetValue("", "")
+                        value = subkey.GetValue("", "")
                         If value = "" Then
-                            additem(app.Name, "", value, ds(1).Replace("{0}", "PersistentHandler"), "key")
+                            additem(subkey.Name, "", value, ds(1).Replace("{0}", "PersistentHandler"), "key")
                         Else
                             If clsid.OpenSubKey(value) Is Nothing Then
-                                additem(app.Name, "", value, ds(3).Replace("{0}", "PersistentHandler"), "key")
+                                additem(subkey.Name, "", value, ds(3).Replace("{0}", "PersistentHandler"), "key")
                             End If
                         End If
                 End Select
@@ -1007,12 +1006,12 @@ Public Class Main
         Next
 
         Dim subsubkey As RegistryKey
-        Me.Invoke(Sub() Slb.Text = com.Name)
-        For Each subkeyname As String In com.GetSubKeyNames
-            app = com.OpenSubKey(subkeyname)
-            For Each subsubkeyname As String In app.GetSubKeyNames
+        Me.Invoke(Sub() Slb.Text = typelib.Name)
+        For Each subkeyname As String In typelib.GetSubKeyNames
+            subkey = typelib.OpenSubKey(subkeyname)
+            For Each subsubkeyname As String In subkey.GetSubKeyNames
                 ' Under each TypeLib version, only locale 0's win32 entry is checked.
-                subsubkey = app.OpenSubKey(subsubkeyname + "\0\win32")
+                subsubkey = subkey.OpenSubKey(subsubkeyname + "\0\win32")
                 If subsubkey IsNot Nothing Then
                     value = subsubkey.GetValue("", "")
                     If value = "" Then
@@ -1024,7 +1023,7 @@ Public Class Main
                     End If
                 End If
 
-                subsubkey = app.OpenSubKey(subsubkeyname + "\HELPDIR")
+                subsubkey = subkey.OpenSubKey(subsubkeyname + "\HELPDIR")
                 If subsubkey IsNot Nothing Then
                     ' Quotes are stripped and a trailing backslash is cut before the test. For
                     ' example, "C:\Help\" is tested as C:\Help.
@@ -1041,11 +1040,11 @@ Public Class Main
             Next
         Next
 
-        Me.Invoke(Sub() Slb.Text = interfacee.Name)
-        For Each subkeyname As String In interfacee.GetSubKeyNames
-            app = interfacee.OpenSubKey(subkeyname)
-            For Each subsubkeyname As String In app.GetSubKeyNames
-                subsubkey = app.OpenSubKey(subsubkeyname)
+        Me.Invoke(Sub() Slb.Text = interfacereg.Name)
+        For Each subkeyname As String In interfacereg.GetSubKeyNames
+            subkey = interfacereg.OpenSubKey(subkeyname)
+            For Each subsubkeyname As String In subkey.GetSubKeyNames
+                subsubkey = subkey.OpenSubKey(subsubkeyname)
                 value = subsubkey.GetValue("", "")
                 ' An empty default value is flagged for any Interface subkey. Only the three names
                 ' below have their target checked.
@@ -1054,7 +1053,7 @@ Public Class Main
                 Else
                     Select Case subsubkeyname.ToLower
                         Case "baseinterface"
-                            If interfacee.OpenSubKey(value) Is Nothing Then
+                            If interfacereg.OpenSubKey(value) Is Nothing Then
                                 additem(subsubkey.Name, "", "", ds(3).Replace("{0}", subsubkeyname), "key")
                             End If
                         Case "proxystubclsid32"
@@ -1062,7 +1061,7 @@ Public Class Main
                                 additem(subsubkey.Name, "", "", ds(3).Replace("{0}", subsubkeyname), "key")
                             End If
                         Case "typelib"
-                            If com.OpenSubKey(value) Is Nothing Then
+                            If typelib.OpenSubKey(value) Is Nothing Then
                                 additem(subsubkey.Name, "", "", ds(3).Replace("{0}", subsubkeyname), "key")
                             End If
                     End Select
@@ -1095,7 +1094,7 @@ Public Class Main
     Dim ignorekey() As String = {"HKEY_LOCAL_MACHINE\SOFTWARE\Classes", "HKEY_CURRENT_USER\Software\Classes"}
     Public Sub scanpathkey(ByVal key As RegistryKey)
         If existstring(ignorekey, key.Name) Then Exit Sub
-        Dim value, temp, subkeyname As String
+        Dim value, path, subkeyname As String
 
         For Each valuename As String In key.GetValueNames
             ' GetValue expands ExpandString data by default, so %variables% are resolved before
@@ -1108,9 +1107,9 @@ Public Class Main
                 If File.Exists(value) = True Or Directory.Exists(value) = True Then
                     Continue For
                 End If
-                temp = getpath(value)
-                If temp.Length > 0 Then
-                    If File.Exists(temp) = False And Directory.Exists(temp) = False Then
+                path = getpath(value)
+                If path.Length > 0 Then
+                    If File.Exists(path) = False And Directory.Exists(path) = False Then
                         additem(key.Name, valuename, value, ds(2), "value")
                     End If
                 End If
