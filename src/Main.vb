@@ -23,7 +23,7 @@ Public Class Main
 
     Delegate Sub SetItemCallback(ByVal item As ListViewItem)
     Delegate Sub SetTextCallback(ByVal node As TreeNode, ByVal text As String)
-    Delegate Sub SetButtonCallback(ByVal b1 As Boolean, ByVal b2 As Boolean)
+    Delegate Sub SetButtonCallback(ByVal canscan As Boolean, ByVal canstop As Boolean)
     Delegate Sub SetNodeCallback(ByVal node As TreeNode)
 
     ''' <summary>
@@ -39,7 +39,7 @@ Public Class Main
     Dim ds() As String = {"Rỗng", "{0} rỗng", "Không hợp lệ", "{0} không hợp lệ"}
     Dim bho As RegistryKey
     ''' <summary>
-    ''' loadedbho stays False while detectbho fills the list. Setting yline.Checked there raises
+    ''' loadedbho stays False while detectbho fills the list. Setting item.Checked there raises
     ''' ItemChecked, and without this guard every row loaded would rename its key in the registry.
     ''' </summary>
     Dim loadedbho As Boolean = False
@@ -281,13 +281,13 @@ Public Class Main
         End If
     End Sub
 
-    Public Sub enablebutton(ByVal b1 As Boolean, ByVal b2 As Boolean)
+    Public Sub enablebutton(ByVal canscan As Boolean, ByVal canstop As Boolean)
         If TS.InvokeRequired Then
             Dim d As New SetButtonCallback(AddressOf enablebutton)
-            Me.Invoke(d, New Object() {b1, b2})
+            Me.Invoke(d, New Object() {canscan, canstop})
         Else
-            Butscan.Enabled = b1
-            Butstop.Enabled = b2
+            Butscan.Enabled = canscan
+            Butstop.Enabled = canstop
         End If
     End Sub
 
@@ -1179,8 +1179,8 @@ Public Class Main
                 ' what was not deleted.
                 total = 0
                 l.Clear()
-                For Each subitem As ListViewItem In LV.Items
-                    l.Add(copyitem(subitem))
+                For Each item In LV.Items
+                    l.Add(copyitem(item))
                     total += 1
                 Next
                 TV.Nodes(0).Text = nodename(nodename.Length - 1) + " : " + CStr(total)
@@ -1214,21 +1214,21 @@ Public Class Main
     Public Sub backupkey(ByVal key As String)
         ' The key must contain a backslash after the hive name. For example,
         ' "HKEY_CURRENT_USER\Software\X" becomes "HKCU" and "\Software\X" for reg.exe.
-        Dim sub1 As String = key.Substring(key.IndexOf("\"))
-        Dim sub2 As String = key.Substring(0, key.IndexOf("\"))
-        Select Case sub2
+        Dim subkey As String = key.Substring(key.IndexOf("\"))
+        Dim hive As String = key.Substring(0, key.IndexOf("\"))
+        Select Case hive
             Case "HKEY_CLASSES_ROOT"
-                sub2 = "HKCR"
+                hive = "HKCR"
             Case "HKEY_CURRENT_USER"
-                sub2 = "HKCU"
+                hive = "HKCU"
             Case "HKEY_LOCAL_MACHINE"
-                sub2 = "HKLM"
+                hive = "HKLM"
         End Select
 
         ' Wait is True, so tmp is complete before it is read back into the backup. The last key's
         ' tmp goes first, so a failed export adds nothing.
         File.Delete(tmp)
-        Shell("reg.exe export """ + (sub2 + sub1).Replace("""", "\""") + """ """ + tmp + """", AppWinStyle.Hide, True)
+        Shell("reg.exe export """ + (hive + subkey).Replace("""", "\""") + """ """ + tmp + """", AppWinStyle.Hide, True)
         If File.Exists(tmp) Then
             Dim lines() As String = File.ReadAllLines(tmp)
             ' The first two lines of reg.exe's export are the version header and a blank line.
@@ -1347,8 +1347,8 @@ Public Class Main
             loadedbho = False
             Dim clsid As RegistryKey = Registry.ClassesRoot.OpenSubKey("CLSID")
             Dim value As String
-            Dim sbkey As RegistryKey
-            Dim yline As ListViewItem
+            Dim classkey As RegistryKey
+            Dim item As ListViewItem
             Dim check As Boolean
             For Each subkeyname As String In bho.GetSubKeyNames
                 ' The trailing "-" is stripped so the CLSID can be looked up. The bare CLSID is
@@ -1360,35 +1360,35 @@ Public Class Main
                     check = True
                 End If
 
-                sbkey = clsid.OpenSubKey(subkeyname)
+                classkey = clsid.OpenSubKey(subkeyname)
                 ' Red marks a helper whose CLSID has no HKCR\CLSID entry, or whose server file
                 ' cannot be found even after getpath.
-                If sbkey Is Nothing Then
-                    yline = LVbho.Items.Add(subkeyname)
-                    yline.SubItems.Add("")
-                    yline.ForeColor = Color.Red
+                If classkey Is Nothing Then
+                    item = LVbho.Items.Add(subkeyname)
+                    item.SubItems.Add("")
+                    item.ForeColor = Color.Red
                 Else
-                    yline = LVbho.Items.Add(sbkey.GetValue("", ""))
-                    Dim server As RegistryKey = sbkey.OpenSubKey("InprocServer32")
-                    yline.SubItems.Add(If(server Is Nothing, "", server.GetValue("", "")))
-                    value = yline.SubItems(1).Text
+                    item = LVbho.Items.Add(classkey.GetValue("", ""))
+                    Dim server As RegistryKey = classkey.OpenSubKey("InprocServer32")
+                    item.SubItems.Add(If(server Is Nothing, "", server.GetValue("", "")))
+                    value = item.SubItems(1).Text
                     If File.Exists(value) Then
                         ' The file path serves as the image key, so rows for the same file share
                         ' one icon key.
                         IL.Images.Add(value, Icon.ExtractAssociatedIcon(value))
-                        yline.ImageKey = value
+                        item.ImageKey = value
                     Else
                         value = getpath(value)
                         If File.Exists(value) Then
                             IL.Images.Add(value, Icon.ExtractAssociatedIcon(value))
-                            yline.ImageKey = value
+                            item.ImageKey = value
                         Else
-                            yline.ForeColor = Color.Red
+                            item.ForeColor = Color.Red
                         End If
                     End If
                 End If
-                yline.SubItems.Add(subkeyname)
-                yline.Checked = check
+                item.SubItems.Add(subkeyname)
+                item.Checked = check
             Next
             loadedbho = True
 
